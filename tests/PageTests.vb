@@ -55,8 +55,9 @@ Public Class PageTests
     End Function
 
     Private Sub AssertEveryProcess(ByVal html As String)
-        Assert.Contains(host.Sleeper.Id & " sleep", Rows(html))
-        Assert.Contains(Rows(html), Function(row) row.StartsWith(Process.GetCurrentProcess().Id & " "))
+        Dim found = Rows(html)
+        Assert.Contains(host.Sleeper.Id & " sleep", found)
+        Assert.Contains(found, Function(row) row.StartsWith(Process.GetCurrentProcess().Id & " "))
     End Sub
 
     <Fact>
@@ -67,8 +68,9 @@ Public Class PageTests
     <Fact>
     Public Sub FilterListsOnlyProcessesOfThatExactName()
         Dim html = host.AjaxRequest("Filter:sleep")
-        Assert.Contains(host.Sleeper.Id & " sleep", Rows(html))
-        Assert.All(Rows(html), Sub(row) Assert.EndsWith(" sleep", row))
+        Dim found = Rows(html)
+        Assert.Contains(host.Sleeper.Id & " sleep", found)
+        Assert.All(found, Sub(row) Assert.EndsWith(" sleep", row))
         Assert.Equal("RadGrid1", Updated(html))
     End Sub
 
